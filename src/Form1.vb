@@ -227,7 +227,7 @@ Public Class Form1
     Private Sub SetPathVars()
         If lblCSVFile.Text <> "" And lblCSVFile.Text <> strClickBrowse Then
             Dim fi As New IO.FileInfo(lblCSVFile.Text)
-            csvPath = fi.DirectoryName & "\"
+            csvPath = fi.DirectoryName & IO.Path.DirectorySeparatorChar
             csvFilename = fi.Name
         End If
 
