@@ -207,7 +207,19 @@ SQLRETURN SQL_API SQLFetch(SQLHSTMT h)
     return SQL_SUCCESS;
 }
 
-/* Give the cell as text, in parts when the buffer is too small */
+/* One UTF-8 character at p into *cp; a byte that is no UTF-8 stands for itself. Returns the bytes taken */
+static int utf8(const unsigned char *p, unsigned *cp)
+{
+    int n = *p < 0xC0 ? 1 : *p < 0xE0 ? 2 : *p < 0xF0 ? 3 : 4;
+    *cp = *p & (0xFF >> (n == 1 ? 0 : n + 1));
+    for (int i = 1; i < n; i++) {
+        if ((p[i] & 0xC0) != 0x80) { *cp = *p; return 1; }
+        *cp = *cp << 6 | (p[i] & 0x3F);
+    }
+    return n;
+}
+
+/* Give the cell as text (SQL_C_WCHAR: UTF-16), in parts when the buffer is too small */
 SQLRETURN SQL_API SQLGetData(SQLHSTMT h, SQLUSMALLINT col, SQLSMALLINT ctype, SQLPOINTER buf, SQLLEN size, SQLLEN *ind)
 {
     Stmt *s = h;
@@ -216,25 +228,36 @@ SQLRETURN SQL_API SQLGetData(SQLHSTMT h, SQLUSMALLINT col, SQLSMALLINT ctype, SQ
     const char *v = s->cells[(s->row + 1) * s->ncols + col - 1];
     if (!v) { if (ind) *ind = SQL_NULL_DATA; return SQL_SUCCESS; }
 
-    size_t *done = &s->done[col - 1], total = strlen(v);
-    if (*done >= total) return SQL_NO_DATA;
+    const unsigned char *p = (const unsigned char *)v + s->done[col - 1];
+    if (!*p) return SQL_NO_DATA;
     int wide = ctype == SQL_C_WCHAR, unit = wide ? sizeof(SQLWCHAR) : 1;
-    size_t left = total - *done, room = size >= unit ? (size_t)size / unit - 1 : 0, n = left < room ? left : room;
-    if (ind) *ind = left * unit;
-    for (size_t i = 0; buf && i <= n && size >= unit; i++) {
-        unsigned char c = i < n ? v[*done + i] : 0;
-        if (wide) ((SQLWCHAR *)buf)[i] = c; else ((char *)buf)[i] = c;
+    size_t room = buf && size > 0 ? size / unit : 0, k = 0, units = 0;
+    unsigned cp;
+    for (const unsigned char *q = p; *q; units += wide && cp > 0xFFFF ? 2 : 1) q += wide ? utf8(q, &cp) : 1;
+    if (ind) *ind = units * unit;
+    while (*p) {
+        int n = wide ? utf8(p, &cp) : 1, need = wide && cp > 0xFFFF ? 2 : 1;
+        if (k + need >= room) break;
+        if (!wide) ((char *)buf)[k++] = *p;
+        else if (need == 2) { ((SQLWCHAR *)buf)[k++] = 0xD7C0 + (cp >> 10); ((SQLWCHAR *)buf)[k++] = 0xDC00 + (cp & 0x3FF); }
+        else ((SQLWCHAR *)buf)[k++] = cp;
+        p += n;
     }
-    *done += n;
-    if (n < left) { strcpy(s->diag.state, "01004"); strcpy(s->diag.msg, "String data, right truncated"); s->diag.set = 1; }
-    return n < left ? SQL_SUCCESS_WITH_INFO : SQL_SUCCESS;
+    if (room && wide) ((SQLWCHAR *)buf)[k] = 0;
+    else if (room) ((char *)buf)[k] = 0;
+    s->done[col - 1] = p - (const unsigned char *)v;
+    if (!*p) return SQL_SUCCESS;
+    strcpy(s->diag.state, "01004"); strcpy(s->diag.msg, "String data, right truncated"); s->diag.set = 1;
+    return SQL_SUCCESS_WITH_INFO;
 }
 
-SQLRETURN SQL_API SQLGetDiagRec(SQLSMALLINT type, SQLHANDLE h, SQLSMALLINT rec, SQLCHAR *state, SQLINTEGER *native,
-                                SQLCHAR *msg, SQLSMALLINT size, SQLSMALLINT *outlen)
+/* The handle's error, once (ODBC 2's error call, which unixODBC asks a driver that has no diagnostic fields) */
+SQLRETURN SQL_API SQLError(SQLHENV env, SQLHDBC dbc, SQLHSTMT stmt, SQLCHAR *state, SQLINTEGER *native,
+                           SQLCHAR *msg, SQLSMALLINT size, SQLSMALLINT *outlen)
 {
-    Diag *d = h;   /* every handle starts with its Diag */
-    if (rec != 1 || !d->set) return SQL_NO_DATA;
+    Diag *d = stmt ? stmt : dbc ? dbc : env;   /* every handle starts with its Diag */
+    if (!d || !d->set) return SQL_NO_DATA;
+    d->set = 0;
     if (state) strcpy((char *)state, d->state);
     if (native) *native = 0;
     return put_str(d->msg, msg, size, outlen);
