@@ -57,10 +57,9 @@ Public Class StartTests
         Assert.True(WaitFor(Function() f.lblSuccessful.Text = "2"))
         f.lblSuccessful.PerformClick()
         Dim w = Application.OpenForms.OfType(Of InfoWindow).Single()
-        Dim log = IO.Directory.GetFiles(Member(f, "AppPath") & "Logs").Select(Function(p) IO.File.ReadAllLines(p).Last()).ToList()
         Assert.Equal("Last Success Message", w.Text)
         Assert.EndsWith("Successful: INSERT INTO notes VALUES ('second')", w.txtMsg.Text)
-        Assert.Contains(w.txtMsg.Text, log)
+        Assert.Equal(Log(f).Last(), w.txtMsg.Text)
         w.Close() : f.Close()
     End Sub
 

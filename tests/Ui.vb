@@ -53,12 +53,18 @@ Module Ui
         Dim f As New Form1
         Dim file = Member(f, "AppPath") & "CSV2ODBC_Settings.xml"
         If settings Is Nothing Then IO.File.Delete(file) Else IO.File.WriteAllText(file, settings)
+        If IO.Directory.Exists(Member(f, "AppPath") & "Logs") Then IO.Directory.Delete(Member(f, "AppPath") & "Logs", True)
         Dialogs.Clear()
         Answering(answer, Sub()
                               f.Show()
                               WaitFor(Function() f.Text <> "CSV2ODBC")
                           End Sub)
         Return f
+    End Function
+
+    ' The lines of the program's logs
+    Function Log(ByVal f As Form1) As String()
+        Return IO.Directory.GetFiles(Member(f, "AppPath") & "Logs").SelectMany(Function(p) IO.File.ReadAllLines(p)).ToArray()
     End Function
 
     ' A settings file for the test DSN, watching csvFile with this SQL template
