@@ -11,6 +11,7 @@ Public Class Form1
     Dim LastFailedMsg As String = ""       ' Stores the most recent Failed message for info purposes
     Dim LastSuccessMsg As String = ""      ' Stores the most recent Success message for info purposes
     Const strClickBrowse As String = "[Click button to browse for file]"
+    Dim LastWindowState As FormWindowState ' The window state at the last resize
 
     Private Delegate Sub UpdateStatusDelegate(ByVal stat As String)
 
@@ -76,6 +77,12 @@ Public Class Form1
             Case FormWindowState.Normal
                 MinimizeToTray(False)
         End Select
+    End Sub
+
+    ' WINDOW MINIMIZED WHERE THAT MOVES NO WINDOW (NO WINDOWS SHELL); SHOWING A MINIMIZED WINDOW RESIZES IT TOO
+    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        If Me.WindowState = FormWindowState.Minimized AndAlso LastWindowState <> FormWindowState.Minimized Then Form1_Move(sender, e)
+        LastWindowState = Me.WindowState
     End Sub
 
 #End Region
@@ -467,16 +474,22 @@ Public Class Form1
             .Title = "Open Log File"
 
             If .ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
-            Process.Start(.FileName)
+            OpenDocument(.FileName)
         End With
         O = Nothing
+    End Sub
+
+
+    ' OPEN A DOCUMENT IN THE DESKTOP'S VIEWER (xdg-open where there is no Windows shell)
+    Private Sub OpenDocument(ByVal File As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & File.Replace("\", "/") & """") Else Process.Start(File)
     End Sub
 
 
     ' MENU ITEM :: HELP FILE
     Private Sub ViewHelpFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewHelpFileToolStripMenuItem.Click
         If IO.File.Exists(AppPath & "CSV2ODBC_Help.mht") Then
-            Process.Start(AppPath & "CSV2ODBC_Help.mht")
+            OpenDocument(AppPath & "CSV2ODBC_Help.mht")
         Else
             MsgBox("Help file not found.", MsgBoxStyle.Exclamation)
         End If
@@ -600,8 +613,8 @@ Public Class Form1
     ' MINIMIZE TO SYSTEM TRAY
     Private Sub MinimizeToTray(Optional ByVal Minimize As Boolean = True)
         trayIcon.Visible = Minimize
-        Me.Visible = Not (Minimize)
         If Not (Minimize) Then Me.WindowState = FormWindowState.Normal
+        Me.Visible = Not (Minimize)
     End Sub
 
 #End Region

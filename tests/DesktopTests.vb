@@ -1,0 +1,37 @@
+' The option toggles, launch at login and the help file (J10, J11, J15)
+Public Class DesktopTests
+
+    <Fact> Sub OptionTogglesAreSavedAndHonouredAtTheNextStart()
+        Dim f = Start(Settings(NewFolder() & "/o.csv", "INSERT INTO t VALUES ('{1}')"))
+        f.MinimizeWhenLaunchedToolStripMenuItem.PerformClick()
+        f.AutoStartToolStripMenuItem.PerformClick()
+        f.ShowStatusOnEachWritebackToolStripMenuItem.PerformClick()
+        f.Close()
+        Dim g = Start(IO.File.ReadAllText(Member(f, "AppPath") & "CSV2ODBC_Settings.xml"))
+        Assert.True(g.MinimizeWhenLaunchedToolStripMenuItem.Checked And g.AutoStartToolStripMenuItem.Checked And g.ShowStatusOnEachWritebackToolStripMenuItem.Checked)
+        Assert.Equal("Active", g.lblStatus.Text)
+        Assert.False(g.Visible)
+        Assert.True(g.trayIcon.Visible)
+        g.Close()
+    End Sub
+
+    <Fact> Sub LaunchAtLoginWritesAndDeletesTheStartupShortcut()
+        Dim lnk = My.Computer.FileSystem.SpecialDirectories.Programs & "/Startup/CSV2ODBC.lnk"
+        Dim f = Start(Nothing)
+        f.LaunchWhenWindowsStartsToolStripMenuItem.PerformClick()
+        Assert.Contains("Path=" & Member(f, "AppPath") & "CSV2ODBC.exe", IO.File.ReadAllText(lnk))
+        f.LaunchWhenWindowsStartsToolStripMenuItem.PerformClick()
+        Assert.False(IO.File.Exists(lnk))
+        f.Close()
+    End Sub
+
+    <Fact> Sub HelpFileShipsBesideTheExeAndWithoutItHelpSaysSo()
+        Dim exeFolder = IO.Path.GetDirectoryName(New Uri(GetType(Form1).Assembly.CodeBase).LocalPath)
+        Assert.True(IO.File.Exists(IO.Path.Combine(exeFolder, "CSV2ODBC_Help.mht")))
+        Dim f = Start(Nothing)   ' the tests run a shadow copy of the exe, without the help file beside it
+        Answering("OK", Sub() f.ViewHelpFileToolStripMenuItem.PerformClick())
+        Assert.Equal("Help file not found.", Dialogs.Last())
+        f.Close()
+    End Sub
+
+End Class
