@@ -612,9 +612,18 @@ Public Class Form1
 
     ' MINIMIZE TO SYSTEM TRAY
     Private Sub MinimizeToTray(Optional ByVal Minimize As Boolean = True)
+        If Minimize AndAlso Environment.OSVersion.Platform = PlatformID.Unix Then ReDockTrayIcon()
         trayIcon.Visible = Minimize
         If Not (Minimize) Then Me.WindowState = FormWindowState.Normal
         Me.Visible = Not (Minimize)
+    End Sub
+
+    ' MONO DOCKS A TRAY ICON IN THE TRAY ONLY ONCE: DOCK A NEW ONE LIKE IT
+    Private Sub ReDockTrayIcon()
+        Dim OldIcon As NotifyIcon = trayIcon
+        trayIcon = New NotifyIcon(components) With {.Icon = OldIcon.Icon, .Text = OldIcon.Text, .BalloonTipIcon = OldIcon.BalloonTipIcon, _
+                                                   .BalloonTipTitle = OldIcon.BalloonTipTitle, .BalloonTipText = OldIcon.BalloonTipText}
+        OldIcon.Dispose()
     End Sub
 
 #End Region

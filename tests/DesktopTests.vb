@@ -1,4 +1,4 @@
-' The option toggles, launch at login and the help file (J10, J11, J15)
+' The option toggles, exit, launch at login and the help file (J10, J17, J11, J15)
 Public Class DesktopTests
 
     <Fact> Sub OptionTogglesAreSavedAndHonouredAtTheNextStart()
@@ -13,6 +13,14 @@ Public Class DesktopTests
         Assert.False(g.Visible)
         Assert.True(g.trayIcon.Visible)
         g.Close()
+    End Sub
+
+    <Fact> Sub ExitEndsTheProgramAndSavesTheSettings()
+        Dim f = Start(Settings(NewFolder() & "/x.csv", "INSERT INTO t VALUES ('{1}')"))
+        f.AutoStartToolStripMenuItem.PerformClick()
+        f.ExitToolStripMenuItem.PerformClick()
+        Assert.True(f.IsDisposed)
+        Assert.Contains("<AutoStart>True</AutoStart>", IO.File.ReadAllText(Member(f, "AppPath") & "CSV2ODBC_Settings.xml"))
     End Sub
 
     <Fact> Sub LaunchAtLoginWritesAndDeletesTheStartupShortcut()
