@@ -81,7 +81,8 @@ Public Class Form1
 
     ' WINDOW MINIMIZED WHERE THAT MOVES NO WINDOW (NO WINDOWS SHELL); SHOWING A MINIMIZED WINDOW RESIZES IT TOO
     Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        If Me.WindowState = FormWindowState.Minimized AndAlso LastWindowState <> FormWindowState.Minimized Then Form1_Move(sender, e)
+        If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Me.WindowState = FormWindowState.Minimized AndAlso _
+           LastWindowState <> FormWindowState.Minimized Then Form1_Move(sender, e)
         LastWindowState = Me.WindowState
     End Sub
 

@@ -68,10 +68,9 @@ Module Ui
     End Function
 
     ' A settings file for the test DSN, watching csvFile with this SQL template
-    Function Settings(ByVal csvFile As String, ByVal sql As String, Optional ByVal autoStart As Boolean = False, Optional ByVal pwd As String = "csv2odbc") As String
-        Return "<CSV2ODBC_Settings><DSN>csv2odbc</DSN><UserID>csv2odbc</UserID><Pwd>" & pwd & "</Pwd><FileWatcher>" & csvFile & _
-               "</FileWatcher><SQLCommand>" & Security.SecurityElement.Escape(sql) & "</SQLCommand><AutoStart>" & autoStart & _
-               "</AutoStart><MinimizeAtLaunch>False</MinimizeAtLaunch><ShowStatusOnWriteback>False</ShowStatusOnWriteback><LaunchOnWindowsStart>False</LaunchOnWindowsStart></CSV2ODBC_Settings>"
+    Function Settings(ByVal csvFile As String, ByVal sql As String) As String
+        Return "<CSV2ODBC_Settings><DSN>csv2odbc</DSN><UserID>csv2odbc</UserID><Pwd>csv2odbc</Pwd><FileWatcher>" & csvFile & _
+               "</FileWatcher><SQLCommand>" & Security.SecurityElement.Escape(sql) & "</SQLCommand></CSV2ODBC_Settings>"
     End Function
 
     ' Runs SQL on the test DSN; returns the first value of a query
