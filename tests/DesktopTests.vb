@@ -1,4 +1,4 @@
-' The option toggles, exit, launch at login and the help file (J10, J17, J11, J15)
+' The option toggles, the tray, exit, launch at login and the help file (J10, J12, J17, J11, J15)
 Public Class DesktopTests
 
     <Fact> Sub OptionTogglesAreSavedAndHonouredAtTheNextStart()
@@ -13,6 +13,17 @@ Public Class DesktopTests
         Assert.False(g.Visible)
         Assert.True(g.trayIcon.Visible)
         g.Close()
+    End Sub
+
+    <Fact> Sub MinimizingHidesIntoTheTrayAndRightClickRestores()
+        Dim f = Start(Settings(NewFolder() & "/m.csv", "INSERT INTO t VALUES ('{1}')"))
+        For Each round In {1, 2}
+            f.WindowState = FormWindowState.Minimized
+            Assert.True(WaitFor(Function() Not f.Visible AndAlso f.trayIcon.Visible))
+            GetType(Form1).GetMethod("trayIcon_MouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.trayIcon, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)})
+            Assert.True(WaitFor(Function() f.Visible AndAlso f.WindowState = FormWindowState.Normal AndAlso Not f.trayIcon.Visible))
+        Next
+        f.Close()
     End Sub
 
     <Fact> Sub ExitEndsTheProgramAndSavesTheSettings()
