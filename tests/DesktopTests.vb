@@ -12,6 +12,7 @@ Public Class DesktopTests
         Assert.Equal("Active", g.lblStatus.Text)
         Assert.False(g.Visible)
         Assert.True(g.trayIcon.Visible)
+        g.trayIcon.Visible = False   ' Mono hangs unloading the tests when a docked tray icon is disposed
         g.Close()
     End Sub
 
