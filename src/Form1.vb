@@ -12,6 +12,7 @@ Public Class Form1
     Dim LastSuccessMsg As String = ""      ' Stores the most recent Success message for info purposes
     Const strClickBrowse As String = "[Click button to browse for file]"
     Dim LastWindowState As FormWindowState ' The window state at the last resize
+    Dim NoWindowsShell As Boolean = Environment.OSVersion.Platform = PlatformID.Unix ' No shell to open documents, no Move on minimizing
 
     Private Delegate Sub UpdateStatusDelegate(ByVal stat As String)
 
@@ -81,8 +82,7 @@ Public Class Form1
 
     ' WINDOW MINIMIZED WHERE THAT MOVES NO WINDOW (NO WINDOWS SHELL); SHOWING A MINIMIZED WINDOW RESIZES IT TOO
     Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Me.WindowState = FormWindowState.Minimized AndAlso _
-           LastWindowState <> FormWindowState.Minimized Then Form1_Move(sender, e)
+        If NoWindowsShell AndAlso Me.WindowState = FormWindowState.Minimized AndAlso LastWindowState <> FormWindowState.Minimized Then Form1_Move(sender, e)
         LastWindowState = Me.WindowState
     End Sub
 
@@ -483,7 +483,7 @@ Public Class Form1
 
     ' OPEN A DOCUMENT IN THE DESKTOP'S VIEWER (xdg-open where there is no Windows shell)
     Private Sub OpenDocument(ByVal File As String)
-        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & File.Replace("\", "/") & """") Else Process.Start(File)
+        If NoWindowsShell Then Process.Start("xdg-open", """" & File.Replace("\", "/") & """") Else Process.Start(File)
     End Sub
 
 
@@ -613,7 +613,7 @@ Public Class Form1
 
     ' MINIMIZE TO SYSTEM TRAY
     Private Sub MinimizeToTray(Optional ByVal Minimize As Boolean = True)
-        If Minimize AndAlso Environment.OSVersion.Platform = PlatformID.Unix Then ReDockTrayIcon()
+        If Minimize AndAlso NoWindowsShell Then ReDockTrayIcon()
         trayIcon.Visible = Minimize
         If Not (Minimize) Then Me.WindowState = FormWindowState.Normal
         Me.Visible = Not (Minimize)

@@ -5,7 +5,6 @@
  * Built and registered by stubs/setup.sh. */
 #include <sql.h>
 #include <sqlext.h>
-#include <ctype.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
