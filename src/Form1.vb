@@ -115,18 +115,18 @@ Public Class Form1
 
         ' Clear the list and then add the USER list
         Me.cboDSNList.Items.Clear()
-        For Each DSNEntry In RootKeyUser.GetValueNames()
+        For Each DSNEntry In If(RootKeyUser Is Nothing, New String() {}, RootKeyUser.GetValueNames())
             Me.cboDSNList.Items.Add(DSNEntry)
         Next DSNEntry
 
         ' Add the SYSTEM list
-        For Each DSNEntry In RootKeySystem.GetValueNames()
+        For Each DSNEntry In If(RootKeySystem Is Nothing, New String() {}, RootKeySystem.GetValueNames())
             Me.cboDSNList.Items.Add(DSNEntry)
         Next DSNEntry
 
         ' close the registry keys
-        RootKeyUser.Close()
-        RootKeySystem.Close()
+        If RootKeyUser IsNot Nothing Then RootKeyUser.Close()
+        If RootKeySystem IsNot Nothing Then RootKeySystem.Close()
     End Sub
 
 
@@ -135,7 +135,7 @@ Public Class Form1
         If Not IO.Directory.Exists(AppPath & "Logs") Then IO.Directory.CreateDirectory(AppPath & "Logs")
 
         Dim sw As IO.StreamWriter
-        sw = New IO.StreamWriter(AppPath & "Logs\CSV2ODBC_" & Now.Year & Now.Month & Now.Day & ".log", True)
+        sw = New IO.StreamWriter(AppPath & "Logs\CSV2ODBC_" & Now.Year & Now.Month.ToString("00") & Now.Day.ToString("00") & ".log", True)
         sw.WriteLine(Now.ToShortTimeString & " - " & msg)
         sw.Close()
         sw = Nothing
@@ -176,7 +176,7 @@ Public Class Form1
                 .WriteStartDocument()
                 .WriteComment("CSV2ODBC" & vbNewLine & "Written by Example Author (author@mail.example)")
                 .WriteStartElement("CSV2ODBC_Settings")
-                .WriteElementString("DSN", cboDSNList.SelectedItem.ToString)
+                .WriteElementString("DSN", CStr(cboDSNList.SelectedItem))
                 .WriteElementString("UserID", txtUserID.Text)
                 .WriteElementString("Pwd", txtPwd.Text)
                 .WriteElementString("FileWatcher", lblCSVFile.Text)
@@ -545,7 +545,7 @@ Public Class Form1
     ' TEST OUR ODBC CONNECTION
     Private Function TestOdbcConnection() As Boolean
         ' Test the odbc connection and then close it
-        ConnStr = "DSN=" & cboDSNList.SelectedItem.ToString & ";UID=" & txtUserID.Text & ";PWD=" & txtPwd.Text & ";"
+        ConnStr = "DSN=" & CStr(cboDSNList.SelectedItem) & ";UID=" & txtUserID.Text & ";PWD=" & txtPwd.Text & ";"
         Dim OConn As New OdbcConnection(ConnStr)
         Try
             OConn.Open()

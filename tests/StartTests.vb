@@ -36,6 +36,16 @@ Public Class StartTests
             Registry.CurrentUser.OpenSubKey(key, True).DeleteValue("TestUserDsn")
             Registry.LocalMachine.OpenSubKey(key, True).DeleteValue("TestSystemDsn")
         End Try
+        Dim userDsns = Registry.CurrentUser.OpenSubKey(key).GetValueNames().ToDictionary(Function(n) n, Function(n) Registry.CurrentUser.OpenSubKey(key).GetValue(n))
+        Registry.CurrentUser.DeleteSubKeyTree(key)   ' no user DSN was ever added
+        Try
+            Dim g = Start(Nothing)
+            Assert.Contains("csv2odbc", g.cboDSNList.Items.Cast(Of String))
+            g.Close()
+        Finally
+            Dim restored = Registry.CurrentUser.CreateSubKey(key)
+            For Each d In userDsns : restored.SetValue(d.Key, d.Value) : Next
+        End Try
     End Sub
 
     <Fact> Sub ConfigureOpensTheBoxesOnlyForThePassword()

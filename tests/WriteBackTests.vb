@@ -30,6 +30,10 @@ Public Class WriteBackTests
         Answering("OK", Sub() f.SaveSettingsToolStripMenuItem.PerformClick())
         Assert.Contains("Connection test to ODBC failed", Dialogs.Single())
         Assert.Equal("Not Configured", f.lblStatus.Text)
+        Configure(f, NewFolder() & "/in.csv", "csv2odbc") : f.cboDSNList.SelectedItem = Nothing
+        Answering("OK", Sub() f.SaveSettingsToolStripMenuItem.PerformClick())
+        Assert.Contains("Connection test to ODBC failed", Dialogs.Single())
+        Assert.Contains("<SQLCommand>INSERT INTO t VALUES ('{1}')</SQLCommand>", IO.File.ReadAllText(Member(f, "AppPath") & "CSV2ODBC_Settings.xml"))
         Configure(f, "/no/such/folder/in.csv", "csv2odbc")
         Answering("OK", Sub() f.SaveSettingsToolStripMenuItem.PerformClick())
         Assert.Contains("not all the settings are properly configured", Dialogs.Single())
