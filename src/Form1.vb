@@ -545,7 +545,7 @@ Public Class Form1
     ' TEST OUR ODBC CONNECTION
     Private Function TestOdbcConnection() As Boolean
         ' Test the odbc connection and then close it
-        ConnStr = "DSN=" & CStr(cboDSNList.SelectedItem) & ";UID=" & txtUserID.Text & ";PWD=" & txtPwd.Text & ";"
+        ConnStr = "DSN=" & CStr(cboDSNList.SelectedItem) & ";UID=" & txtUserID.Text & ";PWD={" & txtPwd.Text.Replace("}", "}}") & "};"
         Dim OConn As New OdbcConnection(ConnStr)
         Try
             OConn.Open()

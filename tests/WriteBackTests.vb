@@ -26,7 +26,7 @@ Public Class WriteBackTests
 
     <Fact> Sub SaveSettingsSaysWhenTheConnectionOrTheFolderIsWrong()
         Dim f = Start(Nothing)
-        Configure(f, NewFolder() & "/in.csv", "wrong")
+        Configure(f, NewFolder() & "/in.csv", "wrong;pw")
         Answering("OK", Sub() f.SaveSettingsToolStripMenuItem.PerformClick())
         Assert.Contains("Connection test to ODBC failed", Dialogs.Single())
         Assert.Equal("Not Configured", f.lblStatus.Text)
