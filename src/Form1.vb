@@ -178,7 +178,7 @@ Public Class Form1
                 .WriteStartElement("CSV2ODBC_Settings")
                 .WriteElementString("DSN", CStr(cboDSNList.SelectedItem))
                 .WriteElementString("UserID", txtUserID.Text)
-                .WriteElementString("Pwd", txtPwd.Text)
+                .WriteElementString("Pwd", Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(txtPwd.Text), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)))
                 .WriteElementString("FileWatcher", lblCSVFile.Text)
                 .WriteElementString("SQLCommand", txtSQL.Text)
                 .WriteElementString("AutoStart", AutoStartToolStripMenuItem.Checked)
@@ -212,7 +212,7 @@ Public Class Form1
                 Select Case xmlR.Name
                     Case "DSN" : cboDSNList.SelectedItem = xmlR.ReadString()
                     Case "UserID" : txtUserID.Text = xmlR.ReadString()
-                    Case "Pwd" : txtPwd.Text = xmlR.ReadString()
+                    Case "Pwd" : txtPwd.Text = UnprotectPwd(xmlR.ReadString())
                     Case "FileWatcher" : lblCSVFile.Text = xmlR.ReadString()
                     Case "SQLCommand" : txtSQL.Text = xmlR.ReadString()
                     Case "AutoStart" : AutoStartToolStripMenuItem.Checked = xmlR.ReadString
@@ -229,6 +229,16 @@ Public Class Form1
         ' Set path/filename global variables
         SetPathVars()
     End Sub
+
+
+    ' THE PASSWORD IS SAVED ENCRYPTED FOR THE USER; ONE SAVED PLAIN IS READ AS IT IS
+    Private Function UnprotectPwd(ByVal Pwd As String) As String
+        Try
+            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(Pwd), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+        Catch
+            Return Pwd
+        End Try
+    End Function
 
 
     ' SETUP PATH AND FILE NAME VARIABLES CONTAINED IN THE SETTINGS
