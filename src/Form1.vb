@@ -284,41 +284,49 @@ Public Class Form1
         ' Build and open connection to csv file
         Dim csvConn As New OdbcConnection("Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=" & csvPath & ";Extensions=asc,csv,tab,txt;")
         Dim csvCmd As New OdbcCommand("SELECT * FROM [" & csvFilename & "]", csvConn)
-        csvConn.Open()
+        Dim sdr As OdbcDataReader = Nothing
+        Try
+            csvConn.Open()
 
-        ' Read the csv file contents
-        Dim sdr As OdbcDataReader = csvCmd.ExecuteReader()
+            ' Read the csv file contents
+            sdr = csvCmd.ExecuteReader()
 
-        ' Build ODBC SQL command for each row
-        While (sdr.Read)
-            Dim ODBCsql As String = txtSQL.Text
+            ' Build ODBC SQL command for each row
+            While (sdr.Read)
+                Dim ODBCsql As String = txtSQL.Text
 
-            ' Parse the SQL template form and build the ODBC SQL command from the csv data
-            For I As Integer = 0 To sdr.FieldCount - 1
-                If ODBCsql.Contains("{" & CStr(I + 1) & "}") Then
-                    If sdr(I) Is DBNull.Value Then
-                        ODBCsql = ODBCsql.Replace("{" & CStr(I + 1) & "}", "")
-                    Else
-                        ODBCsql = ODBCsql.Replace("{" & CStr(I + 1) & "}", CStr(sdr(I)).Replace("'", "''"))  ' Double the single quotes here so the value can be included in a single-quote string in the SQL.
+                ' Parse the SQL template form and build the ODBC SQL command from the csv data
+                For I As Integer = 0 To sdr.FieldCount - 1
+                    If ODBCsql.Contains("{" & CStr(I + 1) & "}") Then
+                        If sdr(I) Is DBNull.Value Then
+                            ODBCsql = ODBCsql.Replace("{" & CStr(I + 1) & "}", "")
+                        Else
+                            ODBCsql = ODBCsql.Replace("{" & CStr(I + 1) & "}", CStr(sdr(I)).Replace("'", "''"))  ' Double the single quotes here so the value can be included in a single-quote string in the SQL.
+                        End If
                     End If
-                End If
-            Next I
+                Next I
 
-            ' Execute the ODBC SQL command - Write it to the ODBC database
-            ExecuteOdbcCommand(ODBCsql)
-        End While
+                ' Execute the ODBC SQL command - Write it to the ODBC database
+                ExecuteOdbcCommand(ODBCsql)
+            End While
 
-        ' Close all ODBC resources
-        sdr.Close()
-        csvConn.Close()
+            ' Close all ODBC resources
+            sdr.Close()
+            csvConn.Close()
 
-        sdr = Nothing
-        csvCmd = Nothing
-        csvConn = Nothing
+            sdr = Nothing
+            csvCmd = Nothing
+            csvConn = Nothing
 
-        ' The file is not deleted until it is completely processed above
-        ' Delete the existing file
-        IO.File.Delete(csvPath & csvFilename)
+            ' The file is not deleted until it is completely processed above
+            ' Delete the existing file
+            IO.File.Delete(csvPath & csvFilename)
+        Catch ex As Exception ' Reading or deleting the file failed: it is left for the next start
+            WriteLog("Failed: " & csvPath & csvFilename & " :: " & ex.Message)
+        Finally
+            If sdr IsNot Nothing Then sdr.Close()
+            If csvConn IsNot Nothing Then csvConn.Close()
+        End Try
     End Sub
 
 #End Region

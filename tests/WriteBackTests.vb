@@ -72,6 +72,14 @@ Public Class WriteBackTests
         Answering("No", Sub() f.StartNowToolStripMenuItem.PerformClick())
         Assert.False(IO.File.Exists(csv))
         Assert.Equal("processed", Db("SELECT string_agg(name, ' ') FROM waiting"))
+        f.StopToolStripMenuItem.PerformClick()
+        IO.File.WriteAllText(csv, "name" & vbLf & "gone" & vbLf)
+        Using gone As New Timer With {.Interval = 10, .Enabled = True}   ' the file goes while the question is open
+            AddHandler gone.Tick, Sub() If Application.OpenForms.Cast(Of Form).Any(Function(d) d.Modal) Then IO.File.Delete(csv)
+            Answering("Yes", Sub() f.StartNowToolStripMenuItem.PerformClick())
+        End Using
+        Assert.Equal("Active", f.lblStatus.Text)
+        Assert.Contains(Log(f), Function(l) l.Contains("Failed: " & csv & " :: "))
         f.Close()
         Dim g = Start(Nothing)
         Answering("OK", Sub() g.StartNowToolStripMenuItem.PerformClick())
