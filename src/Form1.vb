@@ -294,6 +294,15 @@ Public Class Form1
             ' Build ODBC SQL command for each row
             While (sdr.Read)
                 Dim ODBCsql As String = txtSQL.Text
+                Dim Values As New List(Of Object) ' The values of the placeholders outside quotes, in their order in the SQL
+
+                ' A placeholder outside quotes becomes a parameter (?) that takes its value; one inside quotes takes it below
+                ODBCsql = System.Text.RegularExpressions.Regex.Replace(ODBCsql, "'[^']*'|\{\d+\}", Function(m)
+                    For I As Integer = 0 To sdr.FieldCount - 1
+                        If m.Value = "{" & CStr(I + 1) & "}" Then Values.Add(sdr(I)) : Return "?"
+                    Next I
+                    Return m.Value
+                End Function)
 
                 ' Parse the SQL template form and build the ODBC SQL command from the csv data
                 For I As Integer = 0 To sdr.FieldCount - 1
@@ -307,7 +316,7 @@ Public Class Form1
                 Next I
 
                 ' Execute the ODBC SQL command - Write it to the ODBC database
-                ExecuteOdbcCommand(ODBCsql)
+                ExecuteOdbcCommand(ODBCsql, Values.ToArray())
             End While
 
             ' Close all ODBC resources
@@ -577,10 +586,12 @@ Public Class Form1
     End Function
 
 
-    ' EXECUTE ODBC COMMAND
-    Private Sub ExecuteOdbcCommand(ByVal SqlCmd As String)
+    ' EXECUTE ODBC COMMAND (EACH ? TAKES THE NEXT OF THE VALUES; THE LOG SHOWS THEM AFTER THE COMMAND)
+    Private Sub ExecuteOdbcCommand(ByVal SqlCmd As String, ByVal ParamArray Values() As Object)
         Dim OConn As New OdbcConnection(ConnStr)
         Dim OCmd As New OdbcCommand(SqlCmd, OConn)
+        For Each Value As Object In Values : OCmd.Parameters.AddWithValue("", Value) : Next
+        If Values.Length > 0 Then SqlCmd &= " [" & String.Join(", ", Values) & "]"
         Try
             OConn.Open()
             OCmd.ExecuteNonQuery() 'write ODBC data here

@@ -109,7 +109,7 @@ Public Class WriteBackTests
         Assert.True(WaitFor(Function() f.lblSQLTransactions.Text = "3" AndAlso Not IO.File.Exists(csv)))
         Assert.Equal("O'Brien|said ""hi"", Zoë|1 Ann||2", Db("SELECT string_agg(name || '|' || note || '|' || n, ' ' ORDER BY n) FROM quotes"))
         Assert.Equal({"2", "1"}, {f.lblSuccessful.Text, f.lblFailed.Text})
-        Assert.Contains(Log(f), Function(l) l.Contains("Failed: INSERT INTO quotes VALUES ('Bad', 'x', notanumber) :: ") And l.Contains("notanumber"""))
+        Assert.Contains(Log(f), Function(l) l.Contains("Failed: INSERT INTO quotes VALUES ('Bad', 'x', ?) [notanumber] :: ") And l.Contains("type integer: ""notanumber"""))
         f.Close()
     End Sub
 
