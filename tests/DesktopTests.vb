@@ -1,4 +1,4 @@
-' The option toggles, the tray, exit, launch at login and the help file (J10, J12, J17, J11, J15)
+' The option toggles, the tray, exit, launch at login and the help file
 Public Class DesktopTests
 
     <Fact> Sub OptionTogglesAreSavedAndHonouredAtTheNextStart()

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-' The start, the DSN list, the password gate, the last messages and the About box (J1, J2, J3, J6, J13, J16)
+' The start, the DSN list, the password gate, the last messages and the About box
 Public Class StartTests
 
     <Fact> Sub StartReadsSavedSettingsBackIntoTheForm()

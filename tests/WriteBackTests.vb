@@ -1,4 +1,4 @@
-' Saving the settings, watching, writing the rows back and stopping (J5, J7, J8, J9)
+' Saving the settings, watching, writing the rows back and stopping
 Public Class WriteBackTests
 
     ' Fills the boxes as a user does after Setup > Configure
